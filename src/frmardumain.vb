@@ -124,7 +124,7 @@ Public Class frmardumain
     Private Sub bttnsave_Click(ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles bttnsave.Click
 
-        My.Settings.comport = cboports.SelectedIndex
+        My.Settings.comportname = cboports.Text
         My.Settings.boardname = cboboardname.SelectedIndex
         My.Settings.tdtr = chktoggledtr.Checked
         My.Settings.Save()
