@@ -55,7 +55,7 @@ Public Class frmmain
     Private Function run_avrdude(ByVal args As String, ByRef output As String, ByVal showsuccess As Integer) As Integer
         tmrdetect.Enabled = False
         set_controls(0)
-        Me.Refresh()
+        Application.DoEvents()
         avrdude.avrdude_command("avrdude", programmer() & " -p " & lblavrchip.Text & " " & args, output)
         run_avrdude = avrdude.process_output_string(output, showsuccess, 1)
         set_controls(1)

@@ -126,10 +126,11 @@ Public Module harness
     End Function
 
     ''' <summary>
-    ''' The first 32 data bytes of an Intel hex file.
+    ''' The first 32 data bytes of an Intel hex file, 0xFF where it holds none, as avrdude leaves
+    ''' out blank bytes at the end.
     ''' </summary>
     Public Function hex_bytes(ByVal path As String) As Byte()
-        Dim memory(31) As Byte
+        Dim memory() As Byte = Enumerable.Repeat(CByte(&HFF), 32).ToArray()
         For Each line As String In IO.File.ReadAllLines(path)
             Dim address As Integer = Convert.ToInt32(line.Substring(3, 4), 16)
             For i As Integer = 0 To Convert.ToInt32(line.Substring(1, 2), 16) - 1
