@@ -44,9 +44,9 @@ Public Class frmfuseeditor
         Dim selectedchip As String = ""
         selectedchip = cbochip.Text
         fuses = avrdude.getfuses(selectedchip)
-        ' The file is named after the chip text followed by fuseinfo.xml, in the fusedir folder
+        ' The file is named after the chip text followed by fuseinfo.xml, in the Fusedir folder
         ' beside the executable.
-        Dim fusefilepath As String = Application.StartupPath & "\fusedir\" & selectedchip & "fuseinfo.xml"
+        Dim fusefilepath As String = Application.StartupPath & "\Fusedir\" & selectedchip & "fuseinfo.xml"
         ' 0 means no fuse support. 111 is the only value that enables efuse, and cmdsave treats 11
         ' as hfuse and lfuse only.
         If fuses = 0 Then
@@ -140,7 +140,7 @@ Public Class frmfuseeditor
                     fusegrid.Rows(i).Cells(0).Value = fusechildnodes.Attributes(0).Value
                     fusegrid.Rows(i).Cells(1).Value = namenode.Value
                     fusegrid.Rows(i).Cells(3).Value = descnode.InnerText
-                    fusegrid.Rows(i).Cells(2).Value = Convert.ToInt16(maintmpstr)
+                    fusegrid.Rows(i).Cells(2).Value = Convert.ToBoolean(Convert.ToInt16(maintmpstr))
                     i += 1
 
                 End If
@@ -236,7 +236,12 @@ Public Class frmfuseeditor
     End Sub
 
     Private Sub fusegrid_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles fusegrid.CellContentClick
-
+        ' Mono never raises CurrentCellDirtyStateChanged, so a tick is committed and handed on
+        ' here. Where that event has already committed it, as on Windows, nothing is left to do.
+        If e.ColumnIndex = 2 AndAlso CBool(fusegrid.CurrentCell.EditedFormattedValue) <> CBool(fusegrid.CurrentCell.Value) Then
+            fusegrid.CommitEdit(DataGridViewDataErrorContexts.Commit)
+            fusegrid_CurrentCellDirtyStateChanged(sender, e)
+        End If
     End Sub
 
     ''' <summary>
@@ -259,29 +264,29 @@ Public Class frmfuseeditor
         If mcell.Value = True Then
             If fusegrid.CurrentRow.Cells(0).Value = "efuse" Then
                 bitval = CType(Val(fusegrid.CurrentRow.Cells(1).Value), Single)
-                sgn = CType(2 ^ bitval / 2, Single)
+                sgn = CType(2 ^ bitval, Single)
                 efuse -= sgn
             ElseIf fusegrid.CurrentRow.Cells(0).Value = "hfuse" Then
                 bitval = CType(Val(fusegrid.CurrentRow.Cells(1).Value), Single)
-                sgn = CType(2 ^ bitval / 2, Single)
+                sgn = CType(2 ^ bitval, Single)
                 hfuse -= sgn
             ElseIf fusegrid.CurrentRow.Cells(0).Value = "lfuse" Then
                 bitval = CType(Val(fusegrid.CurrentRow.Cells(1).Value), Single)
-                sgn = CType(2 ^ bitval / 2, Single)
+                sgn = CType(2 ^ bitval, Single)
                 lfuse -= sgn
             End If
         Else
             If fusegrid.CurrentRow.Cells(0).Value = "efuse" Then
                 bitval = CType(Val(fusegrid.CurrentRow.Cells(1).Value), Single)
-                sgn = CType(2 ^ bitval / 2, Single)
+                sgn = CType(2 ^ bitval, Single)
                 efuse += sgn
             ElseIf fusegrid.CurrentRow.Cells(0).Value = "hfuse" Then
                 bitval = CType(Val(fusegrid.CurrentRow.Cells(1).Value), Single)
-                sgn = CType(2 ^ bitval / 2, Single)
+                sgn = CType(2 ^ bitval, Single)
                 hfuse += sgn
             ElseIf fusegrid.CurrentRow.Cells(0).Value = "lfuse" Then
                 bitval = CType(Val(fusegrid.CurrentRow.Cells(1).Value), Single)
-                sgn = CType(2 ^ bitval / 2, Single)
+                sgn = CType(2 ^ bitval, Single)
                 lfuse += sgn
             End If
         End If

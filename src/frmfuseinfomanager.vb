@@ -548,7 +548,12 @@ Public Class frmfuseinfomanager
 
 
     Private Sub fuseeditorgrid_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles fuseeditorgrid.CellContentClick
-
+        ' As in the fuse editor, a Reserved tick is handed on here where Mono raises no
+        ' CurrentCellDirtyStateChanged.
+        If e.ColumnIndex = 3 AndAlso CBool(fuseeditorgrid.CurrentCell.EditedFormattedValue) <> CBool(fuseeditorgrid.CurrentCell.Value) Then
+            fuseeditorgrid.CommitEdit(DataGridViewDataErrorContexts.Commit)
+            fuseeditorgrid_CurrentCellDirtyStateChanged(sender, e)
+        End If
     End Sub
 
     Private Sub fuseeditorgrid_CellValueChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles fuseeditorgrid.CellValueChanged
