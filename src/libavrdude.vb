@@ -192,7 +192,7 @@ Public Class libavrdude
         Next
         Try
             FileIO.FileSystem.CreateDirectory(Application.StartupPath & "\Fusedir")
-            FileIO.FileSystem.WriteAllText(fuse_file(chip), line & vbCrLf, True)
+            IO.File.AppendAllText(fuse_file(chip), line & vbCrLf)
             Return 1
         Catch ex As Exception
             Return -1

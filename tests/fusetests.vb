@@ -174,6 +174,19 @@ Public Class fusetests
         raise(frmmain.cbopredef, "OnDropDown")
         frmmain.cbopredef.SelectedItem = "fast clock"
         Assert.AreEqual({"0xFD", "0xDA", "0xFF"}, {frmmain.txtefuse.Text, frmmain.txthfuse.Text, frmmain.txtlfuse.Text})
+        frmfuseeditor.stop_textchanged = True
+        frmfuseeditor.cbochip.Text = "ATmega8"
+        frmfuseeditor.txtpredefname.Text = "slow clock"
+        frmfuseeditor.cmdsave.PerformClick()
+        replug("1e9307")
+        Try
+            Assert.IsTrue(wait_for(Function() frmmain.lblavrchip.Text = "ATmega8", 10))
+            CollectionAssert.AreEqual({"slow clock"}, frmmain.cbopredef.Items)
+            frmmain.cbopredef.SelectedIndex = 0
+            Assert.AreEqual({"0xDA", "0xFF"}, {frmmain.txthfuse.Text, frmmain.txtlfuse.Text})
+        Finally
+            replug("1e950f")
+        End Try
     End Sub
 
     <Test>

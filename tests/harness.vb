@@ -65,6 +65,15 @@ Public Module harness
         Return socat
     End Function
 
+    ''' <summary>
+    ''' Unplugs the stand-in programmer and plugs it in again with a chip of this signature.
+    ''' </summary>
+    Public Sub replug(ByVal signature As String)
+        programmer.Kill()
+        programmer.WaitForExit()
+        start_programmer(signature)
+    End Sub
+
     Public Sub start_programmer(ByVal signature As String)
         programmer = start_standin(IO.Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "..", "stubs", "bin", "usbasp"), signature)
     End Sub

@@ -12,12 +12,6 @@ Public Class maintests
         answer = DialogResult.Yes
     End Sub
 
-    Private Sub replug(ByVal signature As String)
-        programmer.Kill()
-        programmer.WaitForExit()
-        start_programmer(signature)
-    End Sub
-
     <Test>
     Public Sub found_programmer_shows_the_cable_and_the_chip()
         Assert.IsTrue(frmmain.usbcable.Visible)
