@@ -95,6 +95,7 @@ Public Class fusetests
         frmfuseeditor.cbochip.Text = "ATmega328P"
         describe()
         Assert.AreEqual("Fuse Information Saved", messages.Last())
+        Assert.IsFalse(Application.OpenForms.OfType(Of ElsaNix.net.frmfuseinfomanager)().Any())
         Assert.IsTrue(IO.File.Exists(IO.Path.Combine(fusedir, "ATmega328Pfuseinfo.xml")))
         Assert.AreEqual({"0xFF", "0xD9", "0x62"}, {frmfuseeditor.txtefuse.Text, frmfuseeditor.txthfuse.Text, frmfuseeditor.txtlfuse.Text})
         Assert.AreEqual(23, frmfuseeditor.fusegrid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) r.Cells(0).Value <> ""))
