@@ -97,9 +97,8 @@ Public Module harness
 
     Private Sub closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles closer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            Dim text As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             If f.GetType().Name.Contains("MessageBox") Then
-                messages.Add(text.GetValue(f))
+                messages.Add(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
                 f.DialogResult = answer
             ElseIf f.GetType().Name = "DialogForm" And f.Text = "Open" Then
                 f.Controls.OfType(Of ComboBox)().Last(Function(c) c.GetType() Is GetType(ComboBox)).Text = dialog_file
