@@ -29,11 +29,15 @@ Public Class frmardumain
 
         If avrdude.folder_fix() = 0 Then
             MsgBox("Fatal error!!!")
+            bttnupload.Text = "Upload to arduino"
+            bttnupload.Enabled = True
             Exit Sub
         End If
 
         If Not avrdude.copy_file_to_temp(txtfilename.Text, str2k) = 1 Then
             MsgBox("Fatal Error in copying!!!")
+            bttnupload.Text = "Upload to arduino"
+            bttnupload.Enabled = True
             Exit Sub
         End If
 
@@ -71,11 +75,11 @@ Public Class frmardumain
 
             avrdude.process_output_string(txtoutput.Text, 1, 0)
             System.Threading.Thread.Sleep(1000)
-            ' The temp copy is deleted only when the avrdude run did not throw.
             If Not avrdude.delete_temp_file() = 1 Then
                 MsgBox("Fatal Error in deleting!!!")
             End If
         Catch ex As Exception
+            avrdude.delete_temp_file()
             MsgBox(ex.Message)
         End Try
         bttnupload.Text = "Upload to arduino"
@@ -99,9 +103,11 @@ Public Class frmardumain
 
         'lets load boardnames
         avrdude.getboardnames(cboboardname)
-        ' The saved setting is an index into the list getboardnames fills; an index past the last
-        ' item throws during load.
-        cboboardname.Text = CStr(cboboardname.Items(My.Settings.boardname))
+        ' The saved setting is an index into the list getboardnames fills; -1, saved with no board
+        ' chosen, or an index past the last item leaves the board box empty.
+        If My.Settings.boardname >= 0 And My.Settings.boardname < cboboardname.Items.Count Then
+            cboboardname.Text = CStr(cboboardname.Items(My.Settings.boardname))
+        End If
 
         avrdude.getboarddetails(cboboardname.Text, baud, mcu, protocol)
         ' stk500v2 boards always get DTR toggling, overriding the saved choice.

@@ -172,9 +172,10 @@ Public Class frmfuseinfomanager
         Dim isreserved As Integer = 0
         Dim fusename As String = ""
 
-        ' Starts at 1, so a fuse or bit with no match in the file is reported as reserved. On no
-        ' match, returnstring and defval are left as the caller passed them.
+        ' Starts at 1, so a fuse or bit with no match in the file is reported as reserved, with
+        ' defval False. On no match, returnstring is left as the caller passed it.
         isrsv = 1
+        defval = False
         ' External DTDs and entities are not fetched while parsing, so only the content of the
         ' file itself is used.
         xmlDoc.XmlResolver = Nothing
@@ -377,7 +378,7 @@ Public Class frmfuseinfomanager
                                    defval, Chr(34) & ">"}
 
                     fuseinfoxml = String.Concat(parsestring) & vbNewLine & _
-                                            "<description>" & fuseeditorgrid.Rows(linecount).Cells(2).Value & _
+                                            "<description>" & Security.SecurityElement.Escape(fuseeditorgrid.Rows(linecount).Cells(2).Value) & _
                                             "</description>"
                     fuseinfoxml = fuseinfoxml + ControlChars.NewLine & "</bit>"
 
@@ -413,7 +414,7 @@ Public Class frmfuseinfomanager
                                    defval, Chr(34) & ">"}
 
                     fuseinfoxml = String.Concat(parsestring) & vbNewLine & _
-                                            "<description>" & fuseeditorgrid.Rows(linecount).Cells(2).Value & _
+                                            "<description>" & Security.SecurityElement.Escape(fuseeditorgrid.Rows(linecount).Cells(2).Value) & _
                                             "</description>"
                     fuseinfoxml = fuseinfoxml + ControlChars.NewLine & "</bit>"
 
@@ -447,7 +448,7 @@ Public Class frmfuseinfomanager
                                    defval, Chr(34) & ">"}
 
                     fuseinfoxml = String.Concat(parsestring) & vbNewLine & _
-                                            "<description>" & fuseeditorgrid.Rows(linecount).Cells(2).Value & _
+                                            "<description>" & Security.SecurityElement.Escape(fuseeditorgrid.Rows(linecount).Cells(2).Value) & _
                                             "</description>"
                     fuseinfoxml = fuseinfoxml + ControlChars.NewLine & "</bit>"
 
@@ -480,7 +481,7 @@ Public Class frmfuseinfomanager
                                    defval, Chr(34) & ">"}
 
                     fuseinfoxml = String.Concat(parsestring) & vbNewLine & _
-                                            "<description>" & fuseeditorgrid.Rows(linecount).Cells(2).Value & _
+                                            "<description>" & Security.SecurityElement.Escape(fuseeditorgrid.Rows(linecount).Cells(2).Value) & _
                                             "</description>"
                     fuseinfoxml = fuseinfoxml + ControlChars.NewLine & "</bit>"
                 Next
@@ -513,7 +514,7 @@ Public Class frmfuseinfomanager
                                    defval, Chr(34) & ">"}
 
                     fuseinfoxml = String.Concat(parsestring) & vbNewLine & _
-                                            "<description>" & fuseeditorgrid.Rows(linecount).Cells(2).Value & _
+                                            "<description>" & Security.SecurityElement.Escape(fuseeditorgrid.Rows(linecount).Cells(2).Value) & _
                                             "</description>"
                     fuseinfoxml = fuseinfoxml + ControlChars.NewLine & "</bit>"
 

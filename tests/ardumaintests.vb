@@ -18,6 +18,12 @@ Public Class ardumaintests
 
     <Test>
     Public Sub saved_port_board_and_dtr_come_back_at_the_next_start()
+        frmardumain.cboboardname.SelectedIndex = -1
+        frmardumain.bttnsave.PerformClick()
+        frmardumain.Close()
+        ElsaNix.net.My.MySettings.Default.Reload()
+        frmardumain.Show()
+        Assert.AreEqual("", frmardumain.cboboardname.Text)
         CollectionAssert.Contains(frmardumain.cboports.Items, "/dev/ttyUSB0")
         Assert.AreEqual(4, frmardumain.cboboardname.Items.Count)
         frmardumain.cboports.Text = "/dev/ttyS0"
@@ -60,8 +66,19 @@ Public Class ardumaintests
         frmardumain.cboboardname.SelectedIndex = 0
         frmardumain.txtfilename.Text = hexfile & ".missing"
         frmardumain.bttnupload.PerformClick()
-        CollectionAssert.AreEqual({"Select a board.", "Specified file does not exist."}, messages)
+        Dim temp As String = IO.Path.Combine(IO.Path.GetTempPath(), "ElsaNix")
+        If IO.Directory.Exists(temp) Then IO.Directory.Delete(temp, True)
+        frmardumain.txtfilename.Text = hexfile
+        IO.File.WriteAllText(temp, "")
+        frmardumain.bttnupload.PerformClick()
+        IO.File.Delete(temp)
+        IO.Directory.CreateDirectory(IO.Path.Combine(temp, "upload.hex"))
+        frmardumain.bttnupload.PerformClick()
+        IO.Directory.Delete(temp, True)
+        CollectionAssert.AreEqual({"Select a board.", "Specified file does not exist.", "Fatal error!!!", "Fatal Error in copying!!!"}, messages)
         Assert.AreEqual("", frmardumain.txtoutput.Text)
+        Assert.IsTrue(frmardumain.bttnupload.Enabled)
+        Assert.AreEqual("Upload to arduino", frmardumain.bttnupload.Text)
     End Sub
 
     <Test>

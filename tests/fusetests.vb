@@ -35,13 +35,14 @@ Public Class fusetests
     End Function
 
     ''' <summary>
-    ''' In the information manager open for ATmega328P, describes every bit, reserves efuse bit 7,
-    ''' programs hfuse 0xD9 and lfuse 0x62 by default, and saves.
+    ''' In the information manager open for ATmega328P, describes every bit with a text holding an
+    ''' ampersand and angle brackets, reserves efuse bit 7, programs hfuse 0xD9 and lfuse 0x62 by
+    ''' default, and saves.
     ''' </summary>
     Private Sub describe()
         Dim grid As DataGridView = frmfuseinfomanager.fuseeditorgrid
         For Each row As DataGridViewRow In grid.Rows
-            If row.Cells(0).Value <> "" Then row.Cells(2).Value = row.Cells(0).Value & " " & row.Cells(1).Value
+            If row.Cells(0).Value <> "" Then row.Cells(2).Value = row.Cells(0).Value & " & <" & row.Cells(1).Value & ">"
         Next
         click(grid, 0, 3)
         For Each bit As String In {"hfuse 5", "hfuse 2", "hfuse 1", "lfuse 7", "lfuse 4", "lfuse 3", "lfuse 2", "lfuse 0"}
@@ -101,7 +102,7 @@ Public Class fusetests
         Assert.AreEqual(23, frmfuseeditor.fusegrid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) r.Cells(0).Value <> ""))
         frmfuseeditor.cmdfuseinfo.PerformClick()
         Dim grid As DataGridView = frmfuseinfomanager.fuseeditorgrid
-        Assert.AreEqual({"-", "efuse 6", "lfuse 0"}, {grid(2, 0).Value, grid(2, 1).Value, grid(2, 25).Value})
+        Assert.AreEqual({"-", "efuse & <6>", "lfuse & <0>"}, {grid(2, 0).Value, grid(2, 1).Value, grid(2, 25).Value})
         Assert.AreEqual({True, True, False}, {grid(3, 0).Value, grid(4, row_of(grid, "hfuse", 5)).Value, grid(4, row_of(grid, "hfuse", 7)).Value})
     End Sub
 
