@@ -9,9 +9,7 @@ Public Class frmardumain
     Private Sub bttnupload_Click(ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles bttnupload.Click
 
-        Dim avrdude_par_string1 As String
-        Dim str2k As String
-        Dim errbackup As Integer
+        Dim tempfile As String
 
         If cboboardname.Text = "" Then
             MsgBox("Select a board.")
@@ -23,7 +21,7 @@ Public Class frmardumain
             Exit Sub
         End If
 
-        str2k = ""
+        tempfile = ""
         bttnupload.Text = "Please Wait..."
         bttnupload.Enabled = False
 
@@ -34,7 +32,7 @@ Public Class frmardumain
             Exit Sub
         End If
 
-        If Not avrdude.copy_file_to_temp(txtfilename.Text, str2k) = 1 Then
+        If Not avrdude.copy_file_to_temp(txtfilename.Text, tempfile) = 1 Then
             MsgBox("Fatal Error in copying!!!")
             bttnupload.Text = "Upload to arduino"
             bttnupload.Enabled = True
@@ -71,7 +69,7 @@ Public Class frmardumain
             ' ":i" marks the file as Intel hex.
             avrdude.avrdude_command("avrdude", "-c " & protocol & " -P " _
             & cboports.Text & " -b " & cbobaud.Text & " -p " & mcu & " -U flash:w:" _
-            & str2k & ":i", txtoutput.Text)
+            & tempfile & ":i", txtoutput.Text)
 
             avrdude.process_output_string(txtoutput.Text, 1, 0)
             System.Threading.Thread.Sleep(1000)
@@ -87,7 +85,7 @@ Public Class frmardumain
 
     End Sub
 
-    Private Sub frmmain_Load(ByVal sender As System.Object, _
+    Private Sub frmardumain_Load(ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles MyBase.Load
 
         'find port names
