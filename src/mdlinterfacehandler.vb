@@ -93,7 +93,6 @@ Module mdlinterfacehandler
     Sub show_programpic(ByVal appear As Boolean)
         With frmmain
             .programpic.Visible = appear
-            .programpic.Visible = appear
         End With
 
     End Sub

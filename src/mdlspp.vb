@@ -5,11 +5,11 @@ Module mdlspp
     ''' </summary>
     Public Sub get_port_names(ByRef cbo As System.Windows.Forms.ComboBox)
         Dim port As String
-        Dim pnm() As String
-        pnm = System.IO.Ports.SerialPort.GetPortNames
+        Dim portnames() As String
+        portnames = System.IO.Ports.SerialPort.GetPortNames
 
 
-        For Each port In pnm
+        For Each port In portnames
             cbo.Items.Add(port)
             cbo.Text = cbo.Items(0).ToString
         Next
@@ -20,10 +20,8 @@ Module mdlspp
     ''' </summary>
     Public Function find_cboitem(ByRef cbo As ComboBox, ByVal str As String) As Integer
         Dim cbx As Integer = 0
-        Dim start As Integer = 0
-        Dim [end] As Integer = cbo.Items.Count - 1
 
-        For cbx = start To [end]
+        For cbx = 0 To cbo.Items.Count - 1
             If cbo.Items(cbx) = str Then
                 Return 1
             End If
