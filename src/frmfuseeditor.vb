@@ -3,15 +3,15 @@
 ''' tick and 3 for the description.
 ''' </summary>
 Public Class frmfuseeditor
-    Dim im As Integer
+    Dim chiplistloaded As Integer
     Dim avrdude As New libavrdude
     ''' <summary>
     ''' Fuse bytes are kept as running values that start at 0xFF and are shifted by each tick, so
     ''' they are only correct while every change goes through the tick handler or is reloaded.
     ''' </summary>
-    Dim efuse As Single = CType(&HFF, Single)
-    Dim hfuse As Single = CType(&HFF, Single)
-    Dim lfuse As Single = CType(&HFF, Single)
+    Dim efuse As Single = &HFF
+    Dim hfuse As Single = &HFF
+    Dim lfuse As Single = &HFF
     Dim fuses As Integer = 0
     Dim fusenotsupported As Integer = 0
     Public stop_textchanged As Boolean
@@ -29,10 +29,10 @@ Public Class frmfuseeditor
 
 
     Private Sub frmfuseeditor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' im makes sure the chip list is filled at most once per form instance.
-        If im = 0 Then
+        ' The chip list is filled at most once per form instance.
+        If chiplistloaded = 0 Then
             avrdude.load_chip_list(cbochip)
-            im = 1
+            chiplistloaded = 1
         End If
     End Sub
 
@@ -40,7 +40,6 @@ Public Class frmfuseeditor
 
     End Sub
     Public Sub load_fuse_info()
-        Dim mcu As String = ""
         Dim selectedchip As String = ""
         selectedchip = cbochip.Text
         fuses = avrdude.getfuses(selectedchip)
@@ -86,49 +85,44 @@ Public Class frmfuseeditor
     Public Sub load_fuse_data(ByVal mcu As String, ByVal filepath As String)
         ' Reset to 0xFF on every load, because the defaults below are subtracted from these
         ' running values. A second load without this reset would subtract them twice.
-        hfuse = CType(&HFF, Single)
-        lfuse = CType(&HFF, Single)
-        efuse = CType(&HFF, Single)
+        hfuse = &HFF
+        lfuse = &HFF
+        efuse = &HFF
 
         Dim xmlstring As String = ""
-        Dim fusesubstringone As String
-        Dim fusesubstringtwo As String
         Using xmlin As New System.IO.StreamReader(filepath)
             xmlstring = xmlin.ReadToEnd()
             xmlin.Close()
         End Using
         Dim xmlDocument As New Xml.XmlDocument()
 
-        fusesubstringtwo = ""
-        fusesubstringone = ""
         Dim i As Integer = 0
-        Dim j As Integer = 0
         ' With no resolver, parsing fetches no external DTD or entity.
         xmlDocument.XmlResolver = Nothing
         xmlDocument.LoadXml(xmlstring)
         Dim fuseNodelist As Xml.XmlNodeList = xmlDocument.GetElementsByTagName("fuse")
-        Dim fuseNodechildnodelist As Xml.XmlNode
-        Dim fusechildnodes As Xml.XmlNode
+        Dim bitnode As Xml.XmlNode
+        Dim fusenode As Xml.XmlNode
         Dim descnode As Xml.XmlNode
-        Dim namenode As Xml.XmlAttribute
-        Dim checknode As Xml.XmlAttribute
+        Dim numbernode As Xml.XmlAttribute
+        Dim reservednode As Xml.XmlAttribute
         Dim defaultvaluenode As Xml.XmlAttribute
-        Dim maintmpstr As String = ""
+        Dim defaultvalue As String = ""
         'Parse the xml check which is valid for the current fuse byte.
         fusegrid.Rows.Clear()
-        For Each fusechildnodes In fuseNodelist
-            For Each fuseNodechildnodelist In fusechildnodes.ChildNodes
+        For Each fusenode In fuseNodelist
+            For Each bitnode In fusenode.ChildNodes
                 ' In each bit element, the first child is the description. The attributes, in
                 ' order, are the bit number, the show flag (only 0 adds a visible row) and the
                 ' default value. They are read by position, so their order in the file matters.
-                descnode = fuseNodechildnodelist.ChildNodes(0)
-                namenode = fuseNodechildnodelist.Attributes.Item(0)
-                checknode = fuseNodechildnodelist.Attributes.Item(1)
+                descnode = bitnode.ChildNodes(0)
+                numbernode = bitnode.Attributes.Item(0)
+                reservednode = bitnode.Attributes.Item(1)
                 Try
                     ' A file with no third attribute makes this read throw. The grid and fuse
                     ' values are then left half loaded, and the info manager opens instead.
-                    defaultvaluenode = fuseNodechildnodelist.Attributes.Item(2)
-                    maintmpstr = defaultvaluenode.Value
+                    defaultvaluenode = bitnode.Attributes.Item(2)
+                    defaultvalue = defaultvaluenode.Value
                 Catch ex As Exception
                     MsgBox("Error reading default value.Perhaps this fuse information file is from older version." & "Now the Fuse info manager will open.")
                     frmfuseinfomanager.mcuname = mcu
@@ -136,46 +130,46 @@ Public Class frmfuseeditor
                     Exit Sub
                 End Try
                 fusegrid.Rows.Add()
-                If checknode.Value = "0" Then
-                    fusegrid.Rows(i).Cells(0).Value = fusechildnodes.Attributes(0).Value
-                    fusegrid.Rows(i).Cells(1).Value = namenode.Value
+                If reservednode.Value = "0" Then
+                    fusegrid.Rows(i).Cells(0).Value = fusenode.Attributes(0).Value
+                    fusegrid.Rows(i).Cells(1).Value = numbernode.Value
                     fusegrid.Rows(i).Cells(3).Value = descnode.InnerText
-                    fusegrid.Rows(i).Cells(2).Value = Convert.ToBoolean(Convert.ToInt16(maintmpstr))
+                    fusegrid.Rows(i).Cells(2).Value = Convert.ToBoolean(Convert.ToInt16(defaultvalue))
                     i += 1
 
                 End If
                 ' Every bit of the byte counts toward its default, whether or not its row is shown
                 ' in the grid.
-                If fusechildnodes.Attributes(0).Value = "efuse" Then
+                If fusenode.Attributes(0).Value = "efuse" Then
                     ' Net effect of these two checks for one bit: a default of 1 clears the bit
                     ' from 0xFF, and a default of 0 leaves it set, because (0 * 2) ^ n is 0 for
                     ' any bit number above 0. For example, defaults of 1 on bits 7 and 0 give 0xFF
                     ' - 128 - 1 = 0x7E.
-                    If defaultvaluenode.Value = "0" And namenode.Value <> "0" Then
-                        efuse = CType(efuse - ((Val(defaultvaluenode.Value) * 2) ^ Val(namenode.Value)), Single)
-                    ElseIf defaultvaluenode.Value = "1" And namenode.Value = "0" Then
+                    If defaultvaluenode.Value = "0" And numbernode.Value <> "0" Then
+                        efuse = efuse - ((Val(defaultvaluenode.Value) * 2) ^ Val(numbernode.Value))
+                    ElseIf defaultvaluenode.Value = "1" And numbernode.Value = "0" Then
                         efuse -= 1
                     End If
-                    If namenode.Value <> "0" Then
-                        efuse = CType(efuse - ((Val(defaultvaluenode.Value) * 2) ^ Val(namenode.Value)), Single)
+                    If numbernode.Value <> "0" Then
+                        efuse = efuse - ((Val(defaultvaluenode.Value) * 2) ^ Val(numbernode.Value))
                     End If
-                ElseIf fusechildnodes.Attributes(0).Value = "hfuse" Then
-                    If defaultvaluenode.Value = "0" And namenode.Value <> "0" Then
-                        hfuse = CType(hfuse - ((Val(defaultvaluenode.Value) * 2) ^ Val(namenode.Value)), Single)
-                    ElseIf defaultvaluenode.Value = "1" And namenode.Value = "0" Then
+                ElseIf fusenode.Attributes(0).Value = "hfuse" Then
+                    If defaultvaluenode.Value = "0" And numbernode.Value <> "0" Then
+                        hfuse = hfuse - ((Val(defaultvaluenode.Value) * 2) ^ Val(numbernode.Value))
+                    ElseIf defaultvaluenode.Value = "1" And numbernode.Value = "0" Then
                         hfuse -= 1
                     End If
-                    If namenode.Value <> "0" Then
-                        hfuse = CType(hfuse - ((Val(defaultvaluenode.Value) * 2) ^ Val(namenode.Value)), Single)
+                    If numbernode.Value <> "0" Then
+                        hfuse = hfuse - ((Val(defaultvaluenode.Value) * 2) ^ Val(numbernode.Value))
                     End If
-                ElseIf fusechildnodes.Attributes(0).Value = "lfuse" Then
-                    If defaultvaluenode.Value = "0" And namenode.Value <> "0" Then
-                        lfuse = CType(lfuse - ((Val(defaultvaluenode.Value) * 2) ^ Val(namenode.Value)), Single)
-                    ElseIf defaultvaluenode.Value = "1" And namenode.Value = "0" Then
+                ElseIf fusenode.Attributes(0).Value = "lfuse" Then
+                    If defaultvaluenode.Value = "0" And numbernode.Value <> "0" Then
+                        lfuse = lfuse - ((Val(defaultvaluenode.Value) * 2) ^ Val(numbernode.Value))
+                    ElseIf defaultvaluenode.Value = "1" And numbernode.Value = "0" Then
                         lfuse -= 1
                     End If
-                    If namenode.Value <> "0" Then
-                        lfuse = CType(lfuse - ((Val(defaultvaluenode.Value) * 2) ^ Val(namenode.Value)), Single)
+                    If numbernode.Value <> "0" Then
+                        lfuse = lfuse - ((Val(defaultvaluenode.Value) * 2) ^ Val(numbernode.Value))
                     End If
                 End If
             Next
@@ -183,28 +177,26 @@ Public Class frmfuseeditor
             fusegrid.Rows.Add()
             i += 1
         Next
-        Dim tmpfuses As Integer
-        tmpfuses = avrdude.getfuses(mcu)
         ' efuse is written only when getfuses returns 111. Otherwise the efuse box keeps the empty
         ' text set in load_fuse_info.
-        If tmpfuses = 111 Then
+        If avrdude.getfuses(mcu) = 111 Then
             ' Pads a single hex digit to two so the text keeps the 0xXX form that cmdapply asks
             ' for, e.g. 5 becomes 0x05.
             If Hex(efuse).Length = 1 Then
-                txtefuse.Text = ("0x0" & CType(Hex(efuse), String))
+                txtefuse.Text = "0x0" & Hex(efuse)
             Else
-                txtefuse.Text = ("0x" & CType(Hex(efuse), String))
+                txtefuse.Text = "0x" & Hex(efuse)
             End If
         End If
         If Hex(hfuse).Length = 1 Then
-            txthfuse.Text = ("0x0" & CType(Hex(hfuse), String))
+            txthfuse.Text = "0x0" & Hex(hfuse)
         Else
-            txthfuse.Text = ("0x" & CType(Hex(hfuse), String))
+            txthfuse.Text = "0x" & Hex(hfuse)
         End If
         If Hex(lfuse).Length = 1 Then
-            txtlfuse.Text = ("0x0" & CType(Hex(lfuse), String))
+            txtlfuse.Text = "0x0" & Hex(lfuse)
         Else
-            txtlfuse.Text = ("0x" & CType(Hex(lfuse), String))
+            txtlfuse.Text = "0x" & Hex(lfuse)
         End If
     End Sub
 
@@ -250,68 +242,67 @@ Public Class frmfuseeditor
     ''' column, index 2, count.
     ''' </summary>
     Private Sub fusegrid_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles fusegrid.CurrentCellDirtyStateChanged
-        Dim mcell As DataGridViewCheckBoxCell
-        Dim bitval As Single = 0
-        Dim sgn As Single = 0
+        Dim tickcell As DataGridViewCheckBoxCell
+        Dim bitnum As Single = 0
+        Dim bitweight As Single = 0
         If fusegrid.CurrentCellAddress.X = 2 Then
-            mcell = CType(fusegrid.CurrentRow.Cells(2), DataGridViewCheckBoxCell)
+            tickcell = CType(fusegrid.CurrentRow.Cells(2), DataGridViewCheckBoxCell)
         Else
             Exit Sub
         End If
-        ' Commit first so that mcell.Value holds the new tick. Without this, the old state would
-        ' be read and the byte would move the wrong way.
+        ' Commit first so that tickcell.Value holds the new tick. Without this, the old state
+        ' would be read and the byte would move the wrong way.
         If fusegrid.IsCurrentCellDirty Then fusegrid.CommitEdit(DataGridViewDataErrorContexts.Commit)
-        If mcell.Value = True Then
+        If tickcell.Value = True Then
             If fusegrid.CurrentRow.Cells(0).Value = "efuse" Then
-                bitval = CType(Val(fusegrid.CurrentRow.Cells(1).Value), Single)
-                sgn = CType(2 ^ bitval, Single)
-                efuse -= sgn
+                bitnum = Val(fusegrid.CurrentRow.Cells(1).Value)
+                bitweight = 2 ^ bitnum
+                efuse -= bitweight
             ElseIf fusegrid.CurrentRow.Cells(0).Value = "hfuse" Then
-                bitval = CType(Val(fusegrid.CurrentRow.Cells(1).Value), Single)
-                sgn = CType(2 ^ bitval, Single)
-                hfuse -= sgn
+                bitnum = Val(fusegrid.CurrentRow.Cells(1).Value)
+                bitweight = 2 ^ bitnum
+                hfuse -= bitweight
             ElseIf fusegrid.CurrentRow.Cells(0).Value = "lfuse" Then
-                bitval = CType(Val(fusegrid.CurrentRow.Cells(1).Value), Single)
-                sgn = CType(2 ^ bitval, Single)
-                lfuse -= sgn
+                bitnum = Val(fusegrid.CurrentRow.Cells(1).Value)
+                bitweight = 2 ^ bitnum
+                lfuse -= bitweight
             End If
         Else
             If fusegrid.CurrentRow.Cells(0).Value = "efuse" Then
-                bitval = CType(Val(fusegrid.CurrentRow.Cells(1).Value), Single)
-                sgn = CType(2 ^ bitval, Single)
-                efuse += sgn
+                bitnum = Val(fusegrid.CurrentRow.Cells(1).Value)
+                bitweight = 2 ^ bitnum
+                efuse += bitweight
             ElseIf fusegrid.CurrentRow.Cells(0).Value = "hfuse" Then
-                bitval = CType(Val(fusegrid.CurrentRow.Cells(1).Value), Single)
-                sgn = CType(2 ^ bitval, Single)
-                hfuse += sgn
+                bitnum = Val(fusegrid.CurrentRow.Cells(1).Value)
+                bitweight = 2 ^ bitnum
+                hfuse += bitweight
             ElseIf fusegrid.CurrentRow.Cells(0).Value = "lfuse" Then
-                bitval = CType(Val(fusegrid.CurrentRow.Cells(1).Value), Single)
-                sgn = CType(2 ^ bitval, Single)
-                lfuse += sgn
+                bitnum = Val(fusegrid.CurrentRow.Cells(1).Value)
+                bitweight = 2 ^ bitnum
+                lfuse += bitweight
             End If
         End If
         If fuses = 111 Then
 
             If Hex(efuse).Length = 1 Then
-                txtefuse.Text = ("0x0" & CType(Hex(efuse), String))
+                txtefuse.Text = "0x0" & Hex(efuse)
             Else
-                txtefuse.Text = ("0x" & CType(Hex(efuse), String))
+                txtefuse.Text = "0x" & Hex(efuse)
             End If
         End If
         If Hex(hfuse).Length = 1 Then
-            txthfuse.Text = ("0x0" & CType(Hex(hfuse), String))
+            txthfuse.Text = "0x0" & Hex(hfuse)
         Else
-            txthfuse.Text = ("0x" & CType(Hex(hfuse), String))
+            txthfuse.Text = "0x" & Hex(hfuse)
         End If
         If Hex(lfuse).Length = 1 Then
-            txtlfuse.Text = ("0x0" & CType(Hex(lfuse), String))
+            txtlfuse.Text = "0x0" & Hex(lfuse)
         Else
-            txtlfuse.Text = ("0x" & CType(Hex(lfuse), String))
+            txtlfuse.Text = "0x" & Hex(lfuse)
         End If
     End Sub
 
     Public Sub cmdapply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdapply.Click
-        Dim chipfuses As Integer = avrdude.getfuses(cbochip.Text)
         Dim efusebin As String = ""
         Dim hfusebin As String = ""
         Dim lfusebin As String = ""
@@ -328,7 +319,7 @@ Public Class frmfuseeditor
                 Else
                     ' Mid from position 3 drops the 0x prefix, so 0x3F gives 3F. The parsed value
                     ' also replaces the running efuse, so later ticks adjust from the typed byte.
-                    efuse = CType((avrdude.hextodec(Mid(RTrim(LTrim(txtefuse.Text)), 3, 2))), Single)
+                    efuse = avrdude.hextodec(Mid(RTrim(LTrim(txtefuse.Text)), 3, 2))
                     efusebin = avrdude.hextobin(Mid(RTrim(LTrim(txtefuse.Text)), 3, 2))
                 End If
             Else
@@ -459,9 +450,9 @@ Public Class frmfuseeditor
             MsgBox("Use of comma is not allowed.")
             Exit Sub
         End If
-        Dim retvalone As MsgBoxResult = MsgBox("This action cannot be undone or edited or removed in this software," & _
-                                                "are u sure you want to save this fuse configuration using this caption?", MsgBoxStyle.YesNo)
-        If retvalone = MsgBoxResult.No Then
+        Dim answer As MsgBoxResult = MsgBox("This action cannot be undone or edited or removed in this software," & _
+                                             "are u sure you want to save this fuse configuration using this caption?", MsgBoxStyle.YesNo)
+        If answer = MsgBoxResult.No Then
             Exit Sub
         End If
         ' Any other nonzero type matches neither case, so an empty array with a count of 0 is
