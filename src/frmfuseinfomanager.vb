@@ -29,18 +29,18 @@ Public Class frmfuseinfomanager
 
             Case 11 'management for chips with hfuse and lfuse
 
-                Dim frac As Integer = 0
+                Dim rownum As Integer = 0
 
                 fuseeditorgrid.Rows.Clear()
                 'this loop initializes the grid with hfuse
-                For frac = 0 To 7
+                For rownum = 0 To 7
 
                     fuseeditorgrid.Rows.Add()
 
                     ' Column 1 counts down so the MSB is on top: row 0 holds bit 7 and row 7 holds
                     ' bit 0.
-                    fuseeditorgrid(1, frac).Value = 7 - frac
-                    fuseeditorgrid(0, frac).Value = "hfuse"
+                    fuseeditorgrid(1, rownum).Value = 7 - rownum
+                    fuseeditorgrid(0, rownum).Value = "hfuse"
 
                 Next
                 fuseeditorgrid.Rows.Add()
@@ -48,36 +48,36 @@ Public Class frmfuseinfomanager
                 ' the save loops never index it.
                 fuseeditorgrid.Rows(8).ReadOnly = True
 
-                For frac = 9 To 16
+                For rownum = 9 To 16
                     fuseeditorgrid.Rows.Add()
 
                     ' Row 9 maps to bit 7 and row 16 to bit 0.
-                    fuseeditorgrid(1, frac).Value = 16 - frac
-                    fuseeditorgrid(0, frac).Value = "lfuse"
+                    fuseeditorgrid(1, rownum).Value = 16 - rownum
+                    fuseeditorgrid(0, rownum).Value = "lfuse"
 
                 Next
 
             Case 111 'management for chips with efuse, hfuse and lfuse
-                Dim frac As Integer = 0
+                Dim rownum As Integer = 0
                 fuseeditorgrid.Rows.Clear()
 
                 'this loop initializes the grid with efuse
-                For frac = 0 To 7
+                For rownum = 0 To 7
 
                     fuseeditorgrid.Rows.Add()
 
-                    fuseeditorgrid(1, frac).Value = 7 - frac
-                    fuseeditorgrid(0, frac).Value = "efuse"
+                    fuseeditorgrid(1, rownum).Value = 7 - rownum
+                    fuseeditorgrid(0, rownum).Value = "efuse"
 
                 Next
                 fuseeditorgrid.Rows.Add()
                 fuseeditorgrid.Rows(8).ReadOnly = True
 
-                For frac = 9 To 16
+                For rownum = 9 To 16
                     fuseeditorgrid.Rows.Add()
 
-                    fuseeditorgrid(1, frac).Value = 16 - frac
-                    fuseeditorgrid(0, frac).Value = "hfuse"
+                    fuseeditorgrid(1, rownum).Value = 16 - rownum
+                    fuseeditorgrid(0, rownum).Value = "hfuse"
 
                 Next
                 fuseeditorgrid.Rows.Add()
@@ -85,11 +85,11 @@ Public Class frmfuseinfomanager
                 ' 7.
                 fuseeditorgrid.Rows(17).ReadOnly = True
 
-                For frac = 18 To 25
+                For rownum = 18 To 25
                     fuseeditorgrid.Rows.Add()
 
-                    fuseeditorgrid(1, frac).Value = 25 - frac
-                    fuseeditorgrid(0, frac).Value = "lfuse"
+                    fuseeditorgrid(1, rownum).Value = 25 - rownum
+                    fuseeditorgrid(0, rownum).Value = "lfuse"
 
                 Next
 
@@ -104,7 +104,7 @@ Public Class frmfuseinfomanager
             Try
                 Dim fusedata As String = ""
                 Dim outstring As String = ""
-                Dim fusecount As Integer = 0
+                Dim isreserved As Integer = 0
                 Dim bitnum As String = ""
                 Dim fusename As String = ""
 
@@ -126,12 +126,11 @@ Public Class frmfuseinfomanager
                         ' match the number attribute.
                         bitnum = fuseeditorgrid.Rows(i).Cells(1).Value
 
-                        getinfofromxml(fusedata, fusename, bitnum, fusecount, outstring, defval)
+                        getinfofromxml(fusedata, fusename, bitnum, isreserved, outstring, defval)
 
-                        ' fusecount receives the isreserved flag: 0 shows the stored description,
-                        ' and anything else, including a bit missing from the file, is shown as
-                        ' reserved with "-".
-                        If fusecount = 0 Then
+                        ' An isreserved of 0 shows the stored description, and anything else,
+                        ' including a bit missing from the file, is shown as reserved with "-".
+                        If isreserved = 0 Then
                             fuseeditorgrid.Rows(i).Cells(2).Value = outstring
                         Else
                             fuseeditorgrid.Rows(i).Cells(2).Value = "-"
@@ -165,12 +164,11 @@ Public Class frmfuseinfomanager
     Private Sub getinfofromxml(ByVal xmlstring As String, ByVal fuse As String, ByVal bit As String, ByRef isrsv As Integer, ByRef returnstring As String, ByRef defval As Boolean)
         Dim xmlDoc As New XmlDocument
         Dim descriptionnode As XmlNode
-        Dim combinedbits As XmlAttribute
-        Dim nodelist1 As XmlNodeList
-        Dim nodelist2 As XmlNodeList
+        Dim numbernode As XmlAttribute
+        Dim bitnodes As XmlNodeList
+        Dim fusenodes As XmlNodeList
         Dim defaultvalue As Integer = 0
         Dim isreserved As Integer = 0
-        Dim fusename As String = ""
 
         ' Starts at 1, so a fuse or bit with no match in the file is reported as reserved, with
         ' defval False. On no match, returnstring is left as the caller passed it.
@@ -181,26 +179,26 @@ Public Class frmfuseinfomanager
         xmlDoc.XmlResolver = Nothing
         xmlDoc.LoadXml(xmlstring)
 
-        nodelist2 = xmlDoc.GetElementsByTagName("fuse")
+        fusenodes = xmlDoc.GetElementsByTagName("fuse")
 
-        For Each node2 As XmlNode In nodelist2
+        For Each fusenode As XmlNode In fusenodes
             'getting into the child nodes <bit> tag of the fuse node as the description is a childnode of bit tag
-            nodelist1 = node2.ChildNodes
-            For Each node1 As XmlNode In nodelist1
+            bitnodes = fusenode.ChildNodes
+            For Each bitnode As XmlNode In bitnodes
                 ' PreserveWhitespace is off by default, so the line breaks written by cmdok_Click
                 ' do not become nodes and the first child of each <bit> is its <description>.
-                descriptionnode = node1.ChildNodes(0)
+                descriptionnode = bitnode.ChildNodes(0)
                 ' Attributes are read by position: 0 is number, 1 is isreserved and 2 is
                 ' defaultval. This matches the order cmdok_Click writes them in, so both sides
                 ' must change together.
-                combinedbits = node1.Attributes.Item(0)
+                numbernode = bitnode.Attributes.Item(0)
                 ' The attribute text is converted to Integer implicitly. Non-numeric text throws,
                 ' and the outer Try in the Load handler catches it and closes the dialog.
-                isreserved = node1.Attributes.Item(1).Value
+                isreserved = bitnode.Attributes.Item(1).Value
                 Try
                     ' Files whose bits lack a third attribute throw here, and those bits load as
                     ' unprogrammed (0).
-                    defaultvalue = node1.Attributes.Item(2).Value
+                    defaultvalue = bitnode.Attributes.Item(2).Value
 
                 Catch ex As Exception
                     defaultvalue = 0
@@ -208,9 +206,9 @@ Public Class frmfuseinfomanager
 
                 ' The fuse name is taken from the first attribute of <fuse> and compared
                 ' case-sensitively with the grid's "hfuse", "lfuse" or "efuse".
-                If node2.Attributes.Item(0).Value.ToString = fuse Then
+                If fusenode.Attributes.Item(0).Value = fuse Then
 
-                    If bit = combinedbits.Value.ToString Then
+                    If bit = numbernode.Value Then
                         isrsv = isreserved
                         ' Any nonzero defaultval gives True, which shows as a checked (programmed)
                         ' box.
@@ -245,60 +243,60 @@ Public Class frmfuseinfomanager
 
             Case 11 'management for chips with hfuse and lfuse
 
-                Dim frac As Integer = 0
+                Dim rownum As Integer = 0
 
                 fuseeditorgrid.Rows.Clear()
                 'this loop initializes the grid with hfuse
-                For frac = 0 To 7
+                For rownum = 0 To 7
 
                     fuseeditorgrid.Rows.Add()
 
-                    fuseeditorgrid(1, frac).Value = 7 - frac
-                    fuseeditorgrid(0, frac).Value = "hfuse"
+                    fuseeditorgrid(1, rownum).Value = 7 - rownum
+                    fuseeditorgrid(0, rownum).Value = "hfuse"
 
                 Next
                 fuseeditorgrid.Rows.Add()
                 fuseeditorgrid.Rows(8).ReadOnly = True
 
-                For frac = 9 To 16
+                For rownum = 9 To 16
                     fuseeditorgrid.Rows.Add()
 
-                    fuseeditorgrid(1, frac).Value = 16 - frac
-                    fuseeditorgrid(0, frac).Value = "lfuse"
+                    fuseeditorgrid(1, rownum).Value = 16 - rownum
+                    fuseeditorgrid(0, rownum).Value = "lfuse"
 
                 Next
 
             Case 111 'management for chips with efuse, hfuse and lfuse
-                Dim frac As Integer = 0
+                Dim rownum As Integer = 0
                 fuseeditorgrid.Rows.Clear()
 
                 'this loop initializes the grid with efuse
-                For frac = 0 To 7
+                For rownum = 0 To 7
 
                     fuseeditorgrid.Rows.Add()
 
-                    fuseeditorgrid(1, frac).Value = 7 - frac
-                    fuseeditorgrid(0, frac).Value = "efuse"
+                    fuseeditorgrid(1, rownum).Value = 7 - rownum
+                    fuseeditorgrid(0, rownum).Value = "efuse"
 
                 Next
                 fuseeditorgrid.Rows.Add()
                 fuseeditorgrid.Rows(8).ReadOnly = True
 
-                For frac = 9 To 16
+                For rownum = 9 To 16
                     fuseeditorgrid.Rows.Add()
 
-                    fuseeditorgrid(1, frac).Value = 16 - frac
-                    fuseeditorgrid(0, frac).Value = "hfuse"
+                    fuseeditorgrid(1, rownum).Value = 16 - rownum
+                    fuseeditorgrid(0, rownum).Value = "hfuse"
 
                 Next
                 fuseeditorgrid.Rows.Add()
                 fuseeditorgrid.Rows(17).ReadOnly = True
 
-                For frac = 18 To 25
+                For rownum = 18 To 25
                     fuseeditorgrid.Rows.Add()
 
-                    fuseeditorgrid(1, frac).Value = 25 - frac
-                    fuseeditorgrid(0, frac).Value = "lfuse"
+                    fuseeditorgrid(1, rownum).Value = 25 - rownum
+                    fuseeditorgrid(0, rownum).Value = "lfuse"
 
                 Next
 
@@ -563,10 +561,10 @@ Public Class frmfuseinfomanager
 
     Private Sub fuseeditorgrid_CurrentCellDirtyStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fuseeditorgrid.CurrentCellDirtyStateChanged
 
-        Dim ischeckcoloumn As DataGridViewCheckBoxCell
+        Dim reservedcell As DataGridViewCheckBoxCell
         ' Only the Reserved column (index 3) is handled.
         If fuseeditorgrid.CurrentCellAddress.X = 3 Then
-            ischeckcoloumn = fuseeditorgrid.CurrentRow.Cells(3)
+            reservedcell = fuseeditorgrid.CurrentRow.Cells(3)
         Else
             Return
         End If
@@ -579,7 +577,7 @@ Public Class frmfuseinfomanager
 
         ' A reserved bit gets "-" as a locked description, the same way the loader shows reserved
         ' bits. Unticking unlocks the cell but leaves the "-" text.
-        If ischeckcoloumn.Value = True Then
+        If reservedcell.Value = True Then
             fuseeditorgrid.CurrentRow.Cells(2).Value = "-"
             fuseeditorgrid.CurrentRow.Cells(2).ReadOnly = True
 
